@@ -1,7 +1,6 @@
 Public Class frmAbfrage
 
     Private Sub cmdJA_Click(sender As Object, e As EventArgs) Handles cmdJA.Click
-        ' If TitelAuswahl throws, Close is skipped and the window stays open.
         TitelAuswahl()
         Me.Close()
     End Sub
