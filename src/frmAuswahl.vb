@@ -497,10 +497,10 @@ Public Class frmAuswahl
     End Sub
 
     Private Sub txtSearch_TextChanged(sender As Object, e As EventArgs) Handles txtSearch.TextChanged
-        SuchAufruf = "Titelsuche"
         If txtSearch.Text <> "" Then
             txtSearchI.Text = ""
         End If
+        SuchAufruf = "Titelsuche"
         Call StartSuche("")
     End Sub
 
@@ -521,10 +521,10 @@ Public Class frmAuswahl
     End Sub
 
     Private Sub txtSearchI_TextChanged(sender As Object, e As EventArgs) Handles txtSearchI.TextChanged
-        SuchAufruf = "Interpretsuche"
         If txtSearchI.Text <> "" Then
             txtSearch.Text = ""
         End If
+        SuchAufruf = "Interpretsuche"
         Call StartSuche("")
     End Sub
 
