@@ -11,6 +11,7 @@ Public Class AuswahlTests
             Dialog.Dispose()
         Next
         Formulare.frmAuswahl = Nothing
+        Formulare.frmTabelle = Nothing
         Application.DoEvents()
     End Sub
 

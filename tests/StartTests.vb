@@ -60,7 +60,7 @@ Public Class StartTests
     Private Const Hauptfenster As String = "search --onlyvisible --name ^Auswahl.neu.laden$"
 
     Private Function Xdotool(Argumente As String) As Boolean
-        Using Prozess = Diagnostics.Process.Start("xdotool", Argumente)
+        Using Prozess = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("xdotool", Argumente) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
             Prozess.WaitForExit()
             Return Prozess.ExitCode = 0
         End Using
