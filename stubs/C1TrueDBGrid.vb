@@ -45,15 +45,15 @@ Namespace Global.C1.Win.C1TrueDBGrid
     End Class
 
     Public Class Split
-        Private ReadOnly Grid As DataGridView
+        Private ReadOnly Grid As C1TrueDBGrid
 
-        Friend Sub New(Grid As DataGridView)
+        Friend Sub New(Grid As C1TrueDBGrid)
             Me.Grid = Grid
         End Sub
 
         Public ReadOnly Property DisplayColumns(Index As Integer) As C1DataColumn
             Get
-                Return New C1DataColumn(Grid.Columns(Index))
+                Return Grid.Columns(Index)
             End Get
         End Property
     End Class
@@ -67,8 +67,8 @@ Namespace Global.C1.Win.C1TrueDBGrid
 
         Private WithEvents Grid As New DataGridView With {.Dock = DockStyle.Fill, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False}
         Private ReadOnly CaptionLabel As New Label With {.Dock = DockStyle.Top, .TextAlign = ContentAlignment.MiddleCenter}
-        Private Sortierbar As Boolean = True
 
+        Public Property AllowSort As Boolean = True
         Public Property FilterBar As Boolean
         Public Property GroupByCaption As String
         Public ReadOnly Property Images As New List(Of Image)
@@ -114,15 +114,6 @@ Namespace Global.C1.Win.C1TrueDBGrid
             End Get
             Set(value As Boolean)
                 Grid.AllowUserToOrderColumns = value
-            End Set
-        End Property
-
-        Public Property AllowSort As Boolean
-            Get
-                Return Sortierbar
-            End Get
-            Set(value As Boolean)
-                Sortierbar = value
             End Set
         End Property
 
@@ -178,12 +169,12 @@ Namespace Global.C1.Win.C1TrueDBGrid
 
         Public ReadOnly Property Splits(Index As Integer) As Split
             Get
-                Return New Split(Grid)
+                Return New Split(Me)
             End Get
         End Property
 
         Private Sub Grid_ColumnAdded(sender As Object, e As DataGridViewColumnEventArgs) Handles Grid.ColumnAdded
-            e.Column.SortMode = If(Sortierbar, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
+            e.Column.SortMode = If(AllowSort, DataGridViewColumnSortMode.Automatic, DataGridViewColumnSortMode.NotSortable)
         End Sub
 
         ' A press on the grid is its Click, raised before the press moves the current cell, so that the

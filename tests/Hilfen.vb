@@ -53,7 +53,7 @@ Module Hilfen
     ' Beantwortet die nächsten modalen Dialoge der Reihe nach wie ein Benutzer: ein Text kommt in das
     ' Eingabefeld oder wird als Ordner gewählt und mit OK bestätigt, sonst wird der Knopf mit dem Text geklickt.
     Class Dialoge
-        Public ReadOnly Meldungen As New List(Of String)
+        Private ReadOnly Meldungen As New List(Of String)
         Private ReadOnly Antworten As Queue(Of String)
         Private WithEvents Uhr As New Timer With {.Interval = 100, .Enabled = True}
         Private Letzter As Form
