@@ -77,7 +77,7 @@ Module Hilfen
             Dim Felder = Dialog.Controls.OfType(Of TextBox)
             Dim Ordner = TryCast(Dialog.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(Dialog), FolderBrowserDialog)
             Dim Knopf = Dialog.Controls.OfType(Of Button).FirstOrDefault(Function(b) b.Text = If(Felder.Any() OrElse Ordner IsNot Nothing, "OK", Antworten.Peek()))
-            If Knopf Is Nothing Then Return
+            If Knopf Is Nothing Then Dialog.Close() : Return   ' ein unerwarteter Dialog: der Test schlägt fehl, statt zu hängen
             Letzter = Dialog
             Dim Text = Dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             Meldungen.Add(If(Text Is Nothing, Dialog.Controls.OfType(Of Label).FirstOrDefault()?.Text, CStr(Text.GetValue(Dialog))))
