@@ -329,7 +329,7 @@ Public Class frmAuswahl
         Dim cmd As New System.Data.OleDb.OleDbCommand
 
         PWD = InputBox("Eingabe", "Geben Sie das Kennwort ein:")
-        If PWD <> "<ADMIN_PASSWORD>" Then
+        If PWD <> System.Configuration.ConfigurationManager.AppSettings("AdminKennwort") Then
             MessageBox.Show("Falsches Kennwort!")
             Exit Sub
         End If
@@ -420,7 +420,7 @@ Public Class frmAuswahl
 
     Private Sub cmdAusgesucht_Click(sender As Object, e As EventArgs) Handles cmdAusgesucht.Click
         PWD = InputBox("Eingabe", "Geben Sie das Kennwort ein:")
-        If PWD <> "<ADMIN_PASSWORD>" Then
+        If PWD <> System.Configuration.ConfigurationManager.AppSettings("AdminKennwort") Then
             Exit Sub
         End If
         frmTabelle.Show()

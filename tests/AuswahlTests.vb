@@ -58,7 +58,7 @@ Public Class AuswahlTests
         Assert.Equal("Eingabe / Falsches Kennwort!", Dialoge.Ende())
         Assert.Equal(3L, Abfrage("SELECT COUNT(*) FROM tblAuswahl"))
 
-        Dialoge = New Dialoge("<ADMIN_PASSWORD>", Ordner, "Yes", "OK")
+        Dialoge = New Dialoge("Test-Kennwort", Ordner, "Yes", "OK")
         frm.cmdNeuLaden.PerformClick()
         Assert.EndsWith("Alle Titel geladen!", Dialoge.Ende())
         Assert.Equal("Nacht|Max;ohne.mp3|;Sommer|Kai;ton.wav|", Zeilen(frm.C1TrueDBGrid1))
@@ -104,7 +104,7 @@ Public Class AuswahlTests
         Dialoge.Ende()
         Assert.False(Formulare.frmTabelle.Visible)
 
-        Dialoge = New Dialoge("<ADMIN_PASSWORD>")
+        Dialoge = New Dialoge("Test-Kennwort")
         frm.cmdAusgesucht.PerformClick()
         Dialoge.Ende()
         Assert.True(Formulare.frmTabelle.Visible)
