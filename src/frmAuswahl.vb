@@ -436,7 +436,7 @@ Public Class frmAuswahl
                 End If
                 If SuchText <> "" Then
                     sql = "SELECT * FROM tblAuswahl WHERE Titel like ?"
-                    SuchWerte.Add("%" & SuchText & "%")
+                    SuchWerte.Add(If(SuchAufruf = "Dateisuche", SuchText, "%" & SuchText & "%"))
                 Else
                     sql = "SELECT * FROM tblAuswahl"
                 End If

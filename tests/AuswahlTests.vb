@@ -49,6 +49,7 @@ Public Class AuswahlTests
         IO.File.WriteAllBytes(IO.Path.Combine(Ordner, "eins.mp3"), Mp3("Sommer", "Kai"))
         IO.File.WriteAllBytes(IO.Path.Combine(Ordner, "zwei.mp3"), Mp3("Sommer", "Kai"))
         IO.File.WriteAllBytes(IO.Path.Combine(Ordner, "Rock", "drei.MP3"), Mp3("Nacht", "Max"))
+        IO.File.WriteAllBytes(IO.Path.Combine(Ordner, "vier.mp3"), Mp3("Nachtzug", "Max"))
         IO.File.WriteAllBytes(IO.Path.Combine(Ordner, "ohne.mp3"), {1, 2, 3})
         IO.File.WriteAllBytes(IO.Path.Combine(Ordner, "ton.wav"), {1, 2, 3})
         IO.File.WriteAllBytes(IO.Path.Combine(Ordner, "text.txt"), Mp3("Text", "Tom"))
@@ -61,7 +62,7 @@ Public Class AuswahlTests
         Dialoge = New Dialoge("Test-Kennwort", Ordner, "Yes", "OK")
         frm.cmdNeuLaden.PerformClick()
         Assert.EndsWith("Alle Titel geladen!", Dialoge.Ende())
-        Assert.Equal("Nacht|Max;ohne.mp3|;Sommer|Kai;ton.wav|", Zeilen(frm.C1TrueDBGrid1))
+        Assert.Equal("Nacht|Max;Nachtzug|Max;ohne.mp3|;Sommer|Kai;ton.wav|", Zeilen(frm.C1TrueDBGrid1))
         Assert.Equal(Ordner & "/Rock", frm.C1TrueDBGrid1.Columns(2).CellText(0))
         Assert.Equal(Ordner, frm.C1TrueDBGrid1.Columns(2).CellText(1))
     End Sub
