@@ -72,7 +72,7 @@ Public Class frmAuswahl
 
         If System.IO.File.Exists(sFile) Then
             Try
-                Dim stream As New System.IO.FileStream(sFile, System.IO.FileMode.Open)
+                Using stream As New System.IO.FileStream(sFile, System.IO.FileMode.Open, System.IO.FileAccess.Read)
                 stream.Seek(-128, System.IO.SeekOrigin.[End])
 
                 Dim sRead As Byte() = New Byte(127) {}
@@ -89,7 +89,7 @@ Public Class frmAuswahl
                     MP3Inf.Genre = StripNull(sData.Substring(127, 1))
                 End If
 
-                stream.Close()
+                End Using
             Catch ex As Exception
 
             End Try
