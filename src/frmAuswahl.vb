@@ -412,6 +412,7 @@ Public Class frmAuswahl
         Catch ex As Exception
             MessageBox.Show("Fehler beim hinzufügen!")
             Cursor.Current = Cursors.Default
+            Exit Sub
         End Try
         Call Grid_Design()
         MessageBox.Show("Alle Titel geladen!")
