@@ -73,21 +73,21 @@ Public Class frmAuswahl
         If System.IO.File.Exists(sFile) Then
             Try
                 Using stream As New System.IO.FileStream(sFile, System.IO.FileMode.Open, System.IO.FileAccess.Read)
-                stream.Seek(-128, System.IO.SeekOrigin.[End])
+                    stream.Seek(-128, System.IO.SeekOrigin.End)
 
-                Dim sRead As Byte() = New Byte(127) {}
-                stream.Read(sRead, 0, 128)
+                    Dim sRead As Byte() = New Byte(127) {}
+                    stream.Read(sRead, 0, 128)
 
-                Dim sData As String = System.Text.Encoding.[Default].GetString(sRead)
+                    Dim sData As String = System.Text.Encoding.Default.GetString(sRead)
 
-                If (sData.Substring(0, 3) = "TAG") Then
-                    MP3Inf.Titel = StripNull(sData.Substring(3, 30))
-                    MP3Inf.Interpret = StripNull(sData.Substring(33, 30))
-                    MP3Inf.Album = StripNull(sData.Substring(63, 30))
-                    MP3Inf.Jahr = StripNull(sData.Substring(93, 4))
-                    MP3Inf.Kommentar = StripNull(sData.Substring(97, 30))
-                    MP3Inf.Genre = StripNull(sData.Substring(127, 1))
-                End If
+                    If (sData.Substring(0, 3) = "TAG") Then
+                        MP3Inf.Titel = StripNull(sData.Substring(3, 30))
+                        MP3Inf.Interpret = StripNull(sData.Substring(33, 30))
+                        MP3Inf.Album = StripNull(sData.Substring(63, 30))
+                        MP3Inf.Jahr = StripNull(sData.Substring(93, 4))
+                        MP3Inf.Kommentar = StripNull(sData.Substring(97, 30))
+                        MP3Inf.Genre = StripNull(sData.Substring(127, 1))
+                    End If
 
                 End Using
             Catch ex As Exception
